@@ -1,0 +1,27 @@
+Imports System.Windows.Forms
+
+''' <summary>
+''' Shows Windows Forms message boxes that all use one caption.
+''' </summary>
+Public Class MessageBox
+	''' <summary>
+	''' Starts as the product name. It is shared, so setting Caption once applies to every later
+	''' box.
+	''' </summary>
+	Private Shared psstrCaption As String = Application.ProductName
+
+	Public Shared WriteOnly Property Caption() As String
+		Set(ByVal Value As String)
+			psstrCaption = Value
+		End Set
+	End Property
+
+	Public Shared Overloads Function Show(ByVal text As String, ByVal buttons As MessageBoxButtons, ByVal icons As MessageBoxIcon) As DialogResult
+		Return System.Windows.Forms.MessageBox.Show(text, psstrCaption, buttons, icons)
+	End Function
+
+	Public Shared Overloads Function Show(ByVal text As String, ByVal buttons As MessageBoxButtons, ByVal icons As MessageBoxIcon, ByVal defaultButton As MessageBoxDefaultButton) As DialogResult
+		Return System.Windows.Forms.MessageBox.Show(text, psstrCaption, buttons, icons, defaultButton)
+	End Function
+
+End Class

@@ -1,0 +1,57 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents tbrAirstripEditor As ImageEditor.Tools.Toolbar
+    Friend WithEvents wsAirstrip As ImageEditor.Workspace
+    Friend WithEvents dtpLastInspectionDate As DateTimePickerNullable
+    Friend WithEvents grpStrip2 As System.Windows.Forms.GroupBox
+    Friend WithEvents txtRunway1Direction As RunwayDirectionTextbox
+    Friend WithEvents lblRunway2Slope As System.Windows.Forms.Label
+    Friend WithEvents txtRunway1Slope As System.Windows.Forms.TextBox
+    Friend WithEvents txtRunway1StripWidth As System.Windows.Forms.TextBox
+    Friend WithEvents lblRunway2StripWidth As System.Windows.Forms.Label
+    Friend WithEvents txtRunway1Width As System.Windows.Forms.TextBox
+    Friend WithEvents lblRunway2LengthMeters As System.Windows.Forms.Label
+    Friend WithEvents lblRunway2Width As System.Windows.Forms.Label
+    Friend WithEvents lblRunway2StripWidthMeters As System.Windows.Forms.Label
+    Friend WithEvents lblRunway2WidthMeters As System.Windows.Forms.Label
+    Friend WithEvents lblRunway2Length As System.Windows.Forms.Label
+    Friend WithEvents txtRunway1Length As System.Windows.Forms.TextBox
+    Friend WithEvents lblRunway2Direction As System.Windows.Forms.Label
+    Friend WithEvents cmbRunway1Surfaces As System.Windows.Forms.ComboBox
+    Friend WithEvents lblSurface As System.Windows.Forms.Label
+    Friend WithEvents chkFuel As System.Windows.Forms.CheckBox
+    Friend WithEvents chkLighting As System.Windows.Forms.CheckBox
+    Friend WithEvents chkMarkers As System.Windows.Forms.CheckBox
+    Friend WithEvents chkWindsock As System.Windows.Forms.CheckBox
+    Friend WithEvents grpStrip1 As System.Windows.Forms.GroupBox
+    Friend WithEvents txtRunway0Direction As RunwayDirectionTextbox
+    Friend WithEvents lblRunway1Slope As System.Windows.Forms.Label
+    Friend WithEvents txtRunway0Slope As System.Windows.Forms.TextBox
+    Friend WithEvents txtRunway0StripWidth As System.Windows.Forms.TextBox
+    Friend WithEvents lblRunway1StripWidth As System.Windows.Forms.Label
+    Friend WithEvents txtRunway0Width As System.Windows.Forms.TextBox
+    Friend WithEvents lblRunway1LengthMeters As System.Windows.Forms.Label
+    Friend WithEvents lblRunway1Width As System.Windows.Forms.Label
+    Friend WithEvents lblRunway1StripWidthMeters As System.Windows.Forms.Label
+    Friend WithEvents lblRunway1WidthMeters As System.Windows.Forms.Label
+    Friend WithEvents lblRunway1Length As System.Windows.Forms.Label
+    Friend WithEvents txtRunway0Length As System.Windows.Forms.TextBox
+    Friend WithEvents cmbRunway0Surfaces As System.Windows.Forms.ComboBox
+    Friend WithEvents lblRunway1Direction As System.Windows.Forms.Label
+    Friend WithEvents lblRunway1Surface As System.Windows.Forms.Label
+    Friend WithEvents lblElevationFeet As System.Windows.Forms.Label
+    Friend WithEvents cmbState As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbCategory As System.Windows.Forms.ComboBox
+    Friend WithEvents lblLongitudeLatitude As System.Windows.Forms.Label
+    Friend WithEvents lblLastInspectionDate As System.Windows.Forms.Label
+    Friend WithEvents lblCategory As System.Windows.Forms.Label
+    Friend WithEvents lblElevation As System.Windows.Forms.Label
+    Friend WithEvents lblInspectedBy As System.Windows.Forms.Label
+    Friend WithEvents lblState As System.Windows.Forms.Label
+    Friend WithEvents lblMACChart As System.Windows.Forms.Label
+    Friend WithEvents lblName As System.Windows.Forms.Label
+    Friend WithEvents tabAirstrip As System.Windows.Forms.TabControl
+    Friend WithEvents lblSpecialProcedures As System.Windows.Forms.Label
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+End Class

@@ -1,0 +1,5 @@
+Public Enum ProgramEnum
+    dbLicenceDFT = 1
+    dbLicenceQuote
+    dbLicenceAirstrips
+End Enum
