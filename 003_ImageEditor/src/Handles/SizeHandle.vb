@@ -27,8 +27,8 @@ Namespace [Handles]
 
 		Friend Shared Sub OnPaint(ByVal objGraphics As System.Drawing.Graphics, ByVal objAssociatedImage As ImageEditor.Images.Image)
 			Dim objHandle As SizeHandle
-			Dim stBoundsRectangle As Rectangle
-			Dim stRect As Rectangle
+			Dim stBoundsRectangle As System.Drawing.Rectangle
+			Dim stRect As System.Drawing.Rectangle
 
 			stBoundsRectangle = objAssociatedImage.Bounds
 			For Each objHandle In Items
@@ -46,8 +46,8 @@ Namespace [Handles]
 		''' Returns the first grip, in Items order, whose square contains the point, or Nothing
 		''' if no grip does.
 		''' </summary>
-		Friend Shared Function Intersecting(ByVal stBoundsRectangle As Rectangle, ByVal stPoint As Point) As Handle
-			Dim stRect As Rectangle
+		Friend Shared Function Intersecting(ByVal stBoundsRectangle As System.Drawing.Rectangle, ByVal stPoint As Point) As Handle
+			Dim stRect As System.Drawing.Rectangle
 			Dim objHandle As SizeHandle
 
 			For Each objHandle In Items
@@ -60,7 +60,7 @@ Namespace [Handles]
 			Return Nothing
 		End Function
 
-		Private Function Rectangle(ByVal stBoundsRectangle As System.Drawing.Rectangle) As Rectangle
+		Private Function Rectangle(ByVal stBoundsRectangle As System.Drawing.Rectangle) As System.Drawing.Rectangle
 			Dim intX As Integer
 			Dim intY As Integer
 
@@ -83,7 +83,7 @@ Namespace [Handles]
 			ElseIf (Me.peEdges And Edge.Center) <> 0 Then
 				intY = stBoundsRectangle.Top + CType(Math.Round(stBoundsRectangle.Height / 2D, MidpointRounding.AwayFromZero) - 3D, Integer)
 			End If
-			Return New Rectangle(New Point(intX, intY), New Size(pcintHandleWidth, pcintHandleHeight))
+			Return New System.Drawing.Rectangle(New Point(intX, intY), New Size(pcintHandleWidth, pcintHandleHeight))
 		End Function
 
 		Private Shared ReadOnly Property Items() As Handle()

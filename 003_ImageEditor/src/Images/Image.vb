@@ -12,8 +12,8 @@ Namespace Images
     ''' </summary>
     Private psngRotation As Single
     Private pstTranslation As Point
-    Private pdblScaleX As Double
-    Private pdblScaleY As Double
+    Private pdblScaleX As Double = 1
+    Private pdblScaleY As Double = 1
 
     ''' <summary>
     ''' True while the user is rotating. OnPaintHandles skips the handles during that time.

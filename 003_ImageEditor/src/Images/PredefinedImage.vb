@@ -35,7 +35,7 @@ Namespace Images
 
                    ' The four corners of the untransformed image are mapped through the current
                    ' transform, then reduced to one rectangle by CalculateBounds.
-                   stPoints = CreatePointsFromRectangle(New Rectangle(New Point(0, 0), UnTransformedSize))
+                   stPoints = CreatePointsFromRectangle(New System.Drawing.Rectangle(New Point(0, 0), UnTransformedSize))
                    CreateTransform.TransformPoints(stPoints)
                    Return CalculateBounds(stPoints)
                End Get

@@ -18,6 +18,15 @@ Namespace Images
       MyBase.New(stPoints)
     End Sub
 
+    ''' <summary>
+    ''' create a new upward pointing triangle that fills the given bounds
+    ''' </summary>
+    ''' <param name="stBounds">the bounding rectangle of the triangle; the top point is in the middle of its top edge</param>
+    Public Sub New(ByVal stBounds As System.Drawing.Rectangle)
+      Me.New(New Point() {New Point(stBounds.Left + stBounds.Width \ 2, stBounds.Top), _
+                          New Point(stBounds.Right, stBounds.Bottom), New Point(stBounds.Left, stBounds.Bottom)})
+    End Sub
+
     Protected Overrides Sub OnPaintContents(ByVal objGraphics As System.Drawing.Graphics, ByVal objPaintArgs As PaintArgs)
       Dim stPoints() As Point
 

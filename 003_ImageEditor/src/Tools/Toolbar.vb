@@ -84,11 +84,11 @@ Namespace Tools
 		''' The manifest resource name is the assembly name, a dot and the file name. If no resource
 		''' matches, the stream is Nothing and the Bitmap constructor throws.
 		''' </summary>
-		Private Function LoadResourceImage(ByVal strResourceName As String) As Bitmap
+		Private Function LoadResourceImage(ByVal strResourceName As String) As System.Drawing.Bitmap
 			Dim objAssembly As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
 			Dim objStream As IO.Stream = objAssembly.GetManifestResourceStream(objAssembly.GetName.Name & "." & strResourceName)
 			objAssembly = Nothing
-			LoadResourceImage = New Bitmap(objStream)
+			LoadResourceImage = New System.Drawing.Bitmap(objStream)
 			objStream.Close()
 		End Function
 

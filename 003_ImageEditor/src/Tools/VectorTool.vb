@@ -7,7 +7,7 @@ Namespace Tools
 	Public MustInherit Class VectorTool
 		Inherits Tool
 
-		Protected MustOverride Function AssociatedVectorImage(ByVal stBounds As Rectangle) As VectorImage
+		Protected MustOverride Function AssociatedVectorImage(ByVal stBounds As System.Drawing.Rectangle) As VectorImage
 
 #Region "Mouse and Key Event Handlers"
 
@@ -36,7 +36,7 @@ Namespace Tools
 				' inclusive. For example, (13,15) to (10,10) gives location (10,10) and size 4x6.
 				Dim stSize As Size = New Size(Math.Abs(e.X - pstLastPosition.X) + 1, Math.Abs(e.Y - pstLastPosition.Y) + 1)
 				Dim stLocation As Point = New Point(Math.Min(pstLastPosition.X, e.X), Math.Min(pstLastPosition.Y, e.Y))
-				Dim stRectangle As Rectangle = New Rectangle(stLocation, stSize)
+				Dim stRectangle As System.Drawing.Rectangle = New System.Drawing.Rectangle(stLocation, stSize)
 				pobjVectorImage = AssociatedVectorImage(stRectangle)
 				' Formatting is reapplied because each move builds a new image.
 				CopyFormattingTo(pobjVectorImage)
