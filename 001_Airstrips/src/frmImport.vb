@@ -63,7 +63,7 @@ Public Class frmImport
     Catch ex As Exception
       ' Routed through the event handler so the failure is marshalled onto the UI thread like
       ' other messages.
-      Call pobjImporter_Progress("An error occurred. " & ex.Message & " " & ex.StackTrace, IImporter.ProgressType.Failure)
+      Call pobjImporter_Progress("An error occurred. " & ex.Message & " " & ex.StackTrace, IImporter.ProgressType.Error)
     End Try
   End Sub
 
@@ -90,7 +90,7 @@ Public Class frmImport
     If pbCancelled = True Then
       Call Progress_("Import Cancelled", IImporter.ProgressType.Warning)
     Else
-      Call Progress_("Import Completed", IImporter.ProgressType.Success)
+      Call Progress_("Import Completed", IImporter.ProgressType.Information)
     End If
 
     pbIsRunning = False

@@ -33,17 +33,20 @@ Public Class Options
         MyBase.New(OptionsTableName, objDatabase)
     End Sub
 
-    Friend ReadOnly Property RegistrationCode() As String
+    Friend Property RegistrationCode() As String
         Get
             Return Me("RegistrationCode")
         End Get
+        Set(ByVal Value As String)
+            Me("RegistrationCode") = Value
+        End Set
     End Property
 
     ''' <summary>
     ''' A missing or non-numeric value returns 0, which DatabaseUpdate treats as an empty database
     ''' and creates every table.
     ''' </summary>
-    Friend ReadOnly Property DatabaseVersion() As Integer
+    Friend Property DatabaseVersion() As Integer
         Get
             Try
                 Return Integer.Parse(Me("DatabaseVersion"))
@@ -52,6 +55,9 @@ Public Class Options
             End Try
 
         End Get
+        Set(ByVal Value As Integer)
+            Me("DatabaseVersion") = CStr(Value)
+        End Set
     End Property
 
     Friend ReadOnly Property RegisteredCompanyName() As String
