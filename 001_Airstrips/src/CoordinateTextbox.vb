@@ -53,9 +53,9 @@ Public Class CoordinateTextbox
     Public Property Value() As AirstripsDB.Coordinate
         Get
             Try
-                Value = AirstripsDB.Coordinate.Parse(MyBase.Text)
+                Value = Global.AirstripsDB.Coordinate.Parse(MyBase.Text)
             Catch ex As Exception
-                Value = AirstripsDB.Coordinate.Null
+                Value = Global.AirstripsDB.Coordinate.Null
             End Try
 
         End Get
@@ -502,7 +502,7 @@ Public Class CoordinateTextbox
             Text = String.Empty
             SetToDefaults()
         Else
-            MyBase.Text = AirstripsDB.Coordinate.Parse(pstrPolarDirection & _
+            MyBase.Text = Global.AirstripsDB.Coordinate.Parse(pstrPolarDirection & _
                 pstrDegrees & " " & _
                 (Integer.Parse(pstrMinutes) + (Integer.Parse(pstrSeconds) / 10)).ToString("0.0")).ToString
         End If

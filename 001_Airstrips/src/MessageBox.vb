@@ -20,6 +20,13 @@ Public Class MessageBox
 		Return System.Windows.Forms.MessageBox.Show(text, psstrCaption, buttons, icons)
 	End Function
 
+	''' <summary>
+	''' Shows a box with its own caption instead of the shared one.
+	''' </summary>
+	Public Shared Overloads Function Show(ByVal text As String, ByVal caption As String, ByVal buttons As MessageBoxButtons, ByVal icons As MessageBoxIcon) As DialogResult
+		Return System.Windows.Forms.MessageBox.Show(text, caption, buttons, icons)
+	End Function
+
 	Public Shared Overloads Function Show(ByVal text As String, ByVal buttons As MessageBoxButtons, ByVal icons As MessageBoxIcon, ByVal defaultButton As MessageBoxDefaultButton) As DialogResult
 		Return System.Windows.Forms.MessageBox.Show(text, psstrCaption, buttons, icons, defaultButton)
 	End Function

@@ -19,9 +19,9 @@ Public Class RunwayDirectionTextbox
     Public Property Value() As AirstripsDB.RunwayDirection
         Get
             Try
-                Return AirstripsDB.RunwayDirection.Parse(MyBase.Text)
+                Return Global.AirstripsDB.RunwayDirection.Parse(MyBase.Text)
             Catch ex As Exception
-                Return AirstripsDB.RunwayDirection.Null
+                Return Global.AirstripsDB.RunwayDirection.Null
             End Try
 
         End Get
@@ -140,9 +140,9 @@ Public Class RunwayDirectionTextbox
         If strNewDegrees = String.Empty Then
             MyBase.Text = String.Empty
         ElseIf strNewDegrees = "0" Then
-            MyBase.Text = AirstripsDB.RunwayDirection.Parse(pcstrDegreesDefault).ToString()
+            MyBase.Text = Global.AirstripsDB.RunwayDirection.Parse(pcstrDegreesDefault).ToString()
         Else
-            MyBase.Text = AirstripsDB.RunwayDirection.Parse(strNewDegrees).ToString()
+            MyBase.Text = Global.AirstripsDB.RunwayDirection.Parse(strNewDegrees).ToString()
         End If
 
         pstrDegrees = strNewDegrees

@@ -7,8 +7,8 @@ Class SearchTypesList
   ''' Only Name and Abbreviation are offered as search types.
   ''' </summary>
   Public Sub New()
-    MyBase.Add(SearchTypes.Name)
-    MyBase.Add(SearchTypes.Abbreviation)
+    MyBase.Add(SearchTypes.Name, "Name")
+    MyBase.Add(SearchTypes.Abbreviation, "Abbreviation")
   End Sub
 
 End Class

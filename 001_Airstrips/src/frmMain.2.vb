@@ -74,8 +74,8 @@ Partial Public Class frmMain
         Me.txtReferenceLowestSafeAltitude = New System.Windows.Forms.TextBox()
         Me.txtReferenceDistance = New System.Windows.Forms.TextBox()
         Me.txtReferenceTrack = New System.Windows.Forms.TextBox()
-        Me.txtLatitude = New ImageEditor.CoordinateTextbox()
-        Me.txtLongitude = New ImageEditor.CoordinateTextbox()
+        Me.txtLatitude = New CoordinateTextbox()
+        Me.txtLongitude = New CoordinateTextbox()
         Me.txtWACName = New System.Windows.Forms.TextBox()
         Me.txtName = New System.Windows.Forms.TextBox()
         Me.txtElevation = New System.Windows.Forms.TextBox()
@@ -93,9 +93,9 @@ Partial Public Class frmMain
         Me.lblReference0Distance = New System.Windows.Forms.Label()
         Me.tbrAirstripEditor = New ImageEditor.Tools.Toolbar()
         Me.wsAirstrip = New ImageEditor.Workspace()
-        Me.dtpLastInspectionDate = New AirstripsDB.DateTimePickerNullable()
+        Me.dtpLastInspectionDate = New DateTimePickerNullable()
         Me.grpStrip2 = New System.Windows.Forms.GroupBox()
-        Me.txtRunway1Direction = New ImageEditor.RunwayDirectionTextbox()
+        Me.txtRunway1Direction = New RunwayDirectionTextbox()
         Me.lblRunway2Slope = New System.Windows.Forms.Label()
         Me.txtRunway1Slope = New System.Windows.Forms.TextBox()
         Me.txtRunway1StripWidth = New System.Windows.Forms.TextBox()
@@ -115,7 +115,7 @@ Partial Public Class frmMain
         Me.chkMarkers = New System.Windows.Forms.CheckBox()
         Me.chkWindsock = New System.Windows.Forms.CheckBox()
         Me.grpStrip1 = New System.Windows.Forms.GroupBox()
-        Me.txtRunway0Direction = New ImageEditor.RunwayDirectionTextbox()
+        Me.txtRunway0Direction = New RunwayDirectionTextbox()
         Me.lblRunway1Slope = New System.Windows.Forms.Label()
         Me.txtRunway0Slope = New System.Windows.Forms.TextBox()
         Me.txtRunway0StripWidth = New System.Windows.Forms.TextBox()
@@ -690,7 +690,7 @@ Partial Public Class frmMain
         Me.txtLatitude.Name = "txtLatitude"
         Me.txtLatitude.Size = New System.Drawing.Size(112, 21)
         Me.txtLatitude.TabIndex = 15
-        Me.txtLatitude.Type = ImageEditor.CoordinateTextbox.Types.Latitude
+        Me.txtLatitude.Type = CoordinateTextbox.Types.Latitude
         '
         'txtLongitude
         '
@@ -698,7 +698,7 @@ Partial Public Class frmMain
         Me.txtLongitude.Name = "txtLongitude"
         Me.txtLongitude.Size = New System.Drawing.Size(110, 21)
         Me.txtLongitude.TabIndex = 16
-        Me.txtLongitude.Type = ImageEditor.CoordinateTextbox.Types.Longitude
+        Me.txtLongitude.Type = CoordinateTextbox.Types.Longitude
         '
         'txtWACName
         '

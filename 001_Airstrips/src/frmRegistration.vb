@@ -176,8 +176,9 @@ Friend Class frmRegistration
     'purpose:   responds to form close event and processes close logic
     Private Sub frmRegistration_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' UserClosing covers the X button and Alt+F4, so closing the window counts as cancelling
-        ' rather than evaluating.
-        If eventArgs.CloseReason = CloseReason.UserClosing Then
+        ' rather than evaluating. Mono also reports a close by a button's DialogResult as
+        ' UserClosing, so a result already set is kept.
+        If eventArgs.CloseReason = CloseReason.UserClosing AndAlso DialogResult = System.Windows.Forms.DialogResult.None Then
             'X button used to close form, indicate that the user doesn't want to evaluate and wants to cancel
             'and close the application
             DialogResult = System.Windows.Forms.DialogResult.Cancel

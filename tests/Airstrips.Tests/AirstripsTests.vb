@@ -1,0 +1,115 @@
+Imports System.IO
+Imports AirstripsDB
+Imports CrystalDecisions.CrystalReports.Engine
+
+' AirstripsDatabase is one shared instance, so tests that connect it must not run at once.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Each test that needs the database connects the shared instance to a new temporary folder, as
+''' Startup does, and the folder is removed afterwards.
+''' </summary>
+Public Class AirstripsTests
+    Implements IDisposable
+
+    Private ReadOnly pstrFolder As String = Path.Combine(Path.GetTempPath(), "AirstripsTests_" & Guid.NewGuid.ToString("N"))
+
+    Private Sub Connect()
+        Directory.CreateDirectory(pstrFolder)
+        AirstripsDatabase.Instance.Connect(pstrFolder, "", "")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Directory.Exists(pstrFolder) Then Directory.Delete(pstrFolder, True)
+    End Sub
+
+    ''' <summary>
+    ''' Shows the dialog modally, runs the action once it is shown, and returns its result.
+    ''' </summary>
+    Private Shared Function ShowDialogAndDo(ByVal frmDialog As Form, ByVal objAction As Action) As DialogResult
+        AddHandler frmDialog.Shown, Sub(sender, e) objAction()
+        Return frmDialog.ShowDialog()
+    End Function
+
+    ''' <summary>
+    ''' frmFind lists the search types' descriptions and looks the type up again by the text shown.
+    ''' </summary>
+    <Fact>
+    Public Sub FindOffersNameAndAbbreviationAndFindsTheTypeByItsText()
+        Dim objDescriptions As New List(Of String)
+        For Each objItem In Global.Airstrips.Settings.SearchTypes
+            objDescriptions.Add(objItem.Description)
+        Next
+
+        Assert.Equal({"Name", "Abbreviation"}, objDescriptions)
+        Assert.Equal(Global.Airstrips.SearchTypes.Name, Global.Airstrips.Settings.SearchTypes("Name").Enum)
+        Assert.Equal(Global.Airstrips.SearchTypes.Abbreviation, Global.Airstrips.Settings.SearchTypes("abbreviation").Enum)
+    End Sub
+
+    ''' <summary>
+    ''' Registration dialog: Evaluate lets the program go on (OK) in evaluation mode; closing the
+    ''' window cancels, so the program ends.
+    ''' </summary>
+    <Fact>
+    Public Sub RegistrationEvaluateGoesOnAndClosingTheWindowCancels()
+        Connect()
+        Dim objLicencing As Licencing = AirstripsDatabase.Instance.Licencing
+
+        Dim frmEvaluate As New Global.Airstrips.frmRegistration
+        frmEvaluate.Initialize("Airstrips", Global.Airstrips.frmRegistration.RegistrationMode.ProgramRegistration, objLicencing)
+        Assert.Equal(DialogResult.OK, ShowDialogAndDo(frmEvaluate, Sub() frmEvaluate.cmdEvaluate.PerformClick()))
+        Assert.True(objLicencing.IsEvalutionMode)
+
+        Dim frmClosed As New Global.Airstrips.frmRegistration
+        frmClosed.Initialize("Airstrips", Global.Airstrips.frmRegistration.RegistrationMode.ProgramRegistration, objLicencing)
+        Assert.Equal(DialogResult.Cancel, ShowDialogAndDo(frmClosed, Sub() frmClosed.Close()))
+    End Sub
+
+    ''' <summary>
+    ''' Print All: the viewer opens titled "Airstrip" on a data set with one row per saved airstrip,
+    ''' holding its name, details, both runways and its diagram as a picture.
+    ''' </summary>
+    <Fact>
+    Public Sub PrintAllShowsOneRowPerSavedAirstrip()
+        Connect()
+        For Each strName As String In {"Bravo Creek", "Alpha Downs"}
+            Dim objAirstrip As Airstrip = AirstripsDatabase.Instance.Airstrips.Add()
+            objAirstrip.Name = strName
+            objAirstrip.Abbreviation = strName.Substring(0, 3).ToUpper
+            objAirstrip.Elevation = 1200
+            objAirstrip.Runways(1).Length = 800
+            objAirstrip.Save()
+        Next
+
+        ' Show is modal: the viewer is read and closed once it is idle.
+        Dim frmViewer As Global.Airstrips.frmReportViewer = Nothing
+        Dim objIdle As EventHandler = Sub(sender, e)
+                                          For Each frmOpen As Form In Application.OpenForms
+                                              If TypeOf frmOpen Is Global.Airstrips.frmReportViewer Then
+                                                  frmViewer = DirectCast(frmOpen, Global.Airstrips.frmReportViewer)
+                                                  frmViewer.Close()
+                                                  Exit For
+                                              End If
+                                          Next
+                                      End Sub
+        AddHandler Application.Idle, objIdle
+        Try
+            Dim objReportViewer As New Global.Airstrips.AirstripReportViewer()
+            objReportViewer.Show()
+        Finally
+            RemoveHandler Application.Idle, objIdle
+        End Try
+
+        Assert.Equal("Airstrip", frmViewer.Text)
+        Dim objTable As DataTable = DirectCast(frmViewer.crvViewer.ReportSource, ReportDocument).DataSource.Tables("Airstrips")
+        Assert.Equal(2, objTable.Rows.Count)
+        Assert.Equal("Alpha Downs", objTable.Rows(0)("Name"))
+        Assert.Equal("ALP", objTable.Rows(0)("Abbreviation"))
+        Assert.Equal("1200'", objTable.Rows(0)("Elevation"))
+        Assert.Equal(800, objTable.Rows(1)("Runway1Length"))
+        Using objImage As Image = Image.FromStream(New MemoryStream(DirectCast(objTable.Rows(1)("Image"), Byte())))
+            Assert.True(objImage.Width > 0)
+        End Using
+    End Sub
+
+End Class
