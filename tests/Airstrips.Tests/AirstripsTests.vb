@@ -9,12 +9,12 @@ Imports CrystalDecisions.CrystalReports.Engine
 ''' Each test that needs the database connects the shared instance to a new temporary folder, as
 ''' Startup does, and the folder is removed afterwards.
 ''' </summary>
-Public Class AirstripsTests
+Partial Public Class AirstripsTests
     Implements IDisposable
 
     Private ReadOnly pstrFolder As String = Path.Combine(Path.GetTempPath(), "AirstripsTests_" & Guid.NewGuid.ToString("N"))
 
-    Private Sub Connect()
+    Friend Sub Connect()
         Directory.CreateDirectory(pstrFolder)
         AirstripsDatabase.Instance.Connect(pstrFolder, "", "")
     End Sub
@@ -26,9 +26,47 @@ Public Class AirstripsTests
     ''' <summary>
     ''' Shows the dialog modally, runs the action once it is shown, and returns its result.
     ''' </summary>
-    Private Shared Function ShowDialogAndDo(ByVal frmDialog As Form, ByVal objAction As Action) As DialogResult
+    Friend Shared Function ShowDialogAndDo(ByVal frmDialog As Form, ByVal objAction As Action) As DialogResult
         AddHandler frmDialog.Shown, Sub(sender, e) objAction()
         Return frmDialog.ShowDialog()
+    End Function
+
+    ''' <summary>
+    ''' Runs objAction and answers, in the order they open, the modal dialogs it shows (MessageBoxes
+    ''' and the program's own forms, newest first): each gets the next of objAnswers, which must
+    ''' close it; one left over is cancelled. Returns each dialog's message (a MessageBox's text,
+    ''' else the form's Text).
+    ''' </summary>
+    Friend Shared Function AnswerDialogs(ByVal objAction As Action, ByVal ParamArray objAnswers() As Action(Of Form)) As List(Of String)
+        Dim objTexts As New List(Of String)
+        Dim objSeen As New HashSet(Of Form)
+        Dim objIdle As EventHandler =
+            Sub(sender, e)
+                Dim objOpen As New List(Of Form)(Application.OpenForms.Cast(Of Form))
+                objOpen.Reverse()
+                For Each frmOpen As Form In objOpen
+                    If frmOpen.Modal AndAlso frmOpen.Visible AndAlso objSeen.Add(frmOpen) Then
+                        Dim objField = frmOpen.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                        objTexts.Add(If(objField Is Nothing, frmOpen.Text, CStr(objField.GetValue(frmOpen))))
+                        If objTexts.Count <= objAnswers.Length Then objAnswers(objTexts.Count - 1)(frmOpen) Else frmOpen.DialogResult = DialogResult.Cancel
+                        Exit For
+                    End If
+                Next
+            End Sub
+        AddHandler Application.Idle, objIdle
+        Try
+            objAction()
+        Finally
+            RemoveHandler Application.Idle, objIdle
+        End Try
+        Return objTexts
+    End Function
+
+    ''' <summary>
+    ''' An answer for AnswerDialogs that closes the dialog with the given result (a MessageBox's button).
+    ''' </summary>
+    Friend Shared Function Reply(ByVal eResult As DialogResult) As Action(Of Form)
+        Return Sub(frmDialog) frmDialog.DialogResult = eResult
     End Function
 
     ''' <summary>
