@@ -14,13 +14,10 @@ Partial Public Class AirstripsTests
     ''' it and closes it; objAnswers answer the dialogs that follow. Returns their messages.
     ''' </summary>
     Private Shared Function RunMainForm(ByVal objAction As Action(Of frmMain), ByVal ParamArray objAnswers() As Action(Of Form)) As List(Of String)
-        Dim frmShown As New frmMain
-        Dim objAll As New List(Of Action(Of Form)) From {AddressOf FindFirstOrCancel, Sub(frm)
-                                                                                          objAction(frmShown)
-                                                                                          frmShown.Close()
-                                                                                      End Sub}
-        objAll.AddRange(objAnswers)
-        Dim objTexts As List(Of String) = AnswerDialogs(Sub() frmShown.ShowDialog(), objAll.ToArray)
+        Dim objTexts As List(Of String) = MainRun(AddressOf FindFirstOrCancel, Sub(frm)
+                                                                                  objAction(frm)
+                                                                                  frm.Close()
+                                                                              End Sub, objAnswers)
         objTexts.RemoveRange(0, 2)
         Return objTexts
     End Function

@@ -48,11 +48,7 @@ Partial Public Class AirstripsTests
     ''' Lets frmMain's refresh timer run until the title shows strTitle; returns the title.
     ''' </summary>
     Private Shared Function TitleWait(ByVal frm As frmMain, ByVal strTitle As String) As String
-        Dim dtEnd As Date = Date.Now.AddSeconds(5)
-        Do While frm.Text <> strTitle AndAlso Date.Now < dtEnd
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
+        WaitUntil(Function() frm.Text = strTitle)
         Return frm.Text
     End Function
 
