@@ -3,6 +3,7 @@ Option Explicit On
 
 ''' <summary>
 ''' The empty state is shown by a CustomFormat of one space. While empty, Value reads Date.MinValue.
+''' Each switch of CustomFormat is followed by Invalidate, since Mono does not repaint on it.
 ''' </summary>
 Public Class DateTimePickerNullable
     Inherits DateTimePicker
@@ -28,12 +29,14 @@ Public Class DateTimePickerNullable
                 CustomFormat = Threading.Thread.CurrentThread.CurrentCulture.DateTimeFormat.ShortDatePattern
                 MyBase.Value = dtmNewValue
             End If
+            Invalidate()
         End Set
     End Property
 
     Protected Overrides Sub OnKeyUp(ByVal e As System.Windows.Forms.KeyEventArgs)
         If e.KeyCode = Keys.Delete Or e.KeyCode = Keys.Back Then
             CustomFormat = " "
+            Invalidate()
         End If
         MyBase.OnKeyUp(e)
     End Sub
@@ -49,6 +52,7 @@ Public Class DateTimePickerNullable
     Protected Overrides Sub OnValueChanged(ByVal eventargs As System.EventArgs)
         ' Any value change, including one picked from the calendar, leaves the empty state.
         CustomFormat = Threading.Thread.CurrentThread.CurrentCulture.DateTimeFormat.ShortDatePattern
+        Invalidate()
         MyBase.OnValueChanged(eventargs)
     End Sub
 

@@ -45,10 +45,14 @@ Imports DatabaseObjects.SQL
     End Property
 
     ''' <summary>
-    ''' Adds objImage on top of the diagram.
+    ''' Adds objImage on top of the diagram; an image already held (one brought to the front
+    ''' is added to its workspace again) keeps its one object, whose z-order SaveAll takes.
     ''' </summary>
     Public Function Add(ByVal objImage As ImageEditor.Images.Image) As AirstripVisualObject
-        Dim objVisualObject As New AirstripVisualObject(Me, objImage)
+        Dim objVisualObject As AirstripVisualObject = Find(objImage)
+        If objVisualObject IsNot Nothing Then Return objVisualObject
+
+        objVisualObject = New AirstripVisualObject(Me, objImage)
         List.Add(objVisualObject)
         Return objVisualObject
     End Function

@@ -115,17 +115,19 @@ Public Class DiagramTests
     Public Sub ZOrderOnTheWorkspaceIsSaved()
         Dim objAirstrip As Airstrip = Db.Airstrips.Add()
         objAirstrip.Name = "Layered Strip"
+        ' As in frmMain, every image added to the workspace (Bring to Front adds it again) goes to VisualObjects.
         Dim objWorkspace As New ImageEditor.Workspace
+        AddHandler objWorkspace.ImageAdded, AddressOf objAirstrip.VisualObjects.Add
         Dim objBottom As New Ellipse(New Drawing.Rectangle(0, 0, 10, 10))
         Dim objTop As New Freehand(New Point() {New Point(1, 1), New Point(5, 9), New Point(7, 2)})
         For Each objImage As Image In New Image() {objBottom, objTop}
-            objAirstrip.VisualObjects.Add(objImage)
             objWorkspace.Images.Add(objImage)
         Next
         objBottom.BringToFront()
         objAirstrip.Save()
 
         Dim objImages As New List(Of Image)(Reload("Layered Strip").VisualObjects)
+        Assert.Equal(2, objImages.Count)
         Assert.IsType(Of Freehand)(objImages(0))
         Assert.Equal(objTop.Points, CType(objImages(0), Freehand).Points)
         Assert.IsType(Of Ellipse)(objImages(1))
