@@ -119,24 +119,16 @@ Partial Public Class AirstripsTests
             objAirstrip.Save()
         Next
 
-        ' Show is modal: the viewer is read and closed once it is idle.
+        ' Show is modal: the viewer is read and closed as the dialog it opens.
         Dim frmViewer As Global.Airstrips.frmReportViewer = Nothing
-        Dim objIdle As EventHandler = Sub(sender, e)
-                                          For Each frmOpen As Form In Application.OpenForms
-                                              If TypeOf frmOpen Is Global.Airstrips.frmReportViewer Then
-                                                  frmViewer = DirectCast(frmOpen, Global.Airstrips.frmReportViewer)
-                                                  frmViewer.Close()
-                                                  Exit For
-                                              End If
-                                          Next
-                                      End Sub
-        AddHandler Application.Idle, objIdle
-        Try
-            Dim objReportViewer As New Global.Airstrips.AirstripReportViewer()
-            objReportViewer.Show()
-        Finally
-            RemoveHandler Application.Idle, objIdle
-        End Try
+        AnswerDialogs(Sub()
+                          Dim objReportViewer As New Global.Airstrips.AirstripReportViewer()
+                          objReportViewer.Show()
+                      End Sub,
+                      Sub(frm)
+                          frmViewer = DirectCast(frm, Global.Airstrips.frmReportViewer)
+                          frmViewer.Close()
+                      End Sub)
 
         Assert.Equal("Airstrip", frmViewer.Text)
         Dim objTable As DataTable = DirectCast(frmViewer.crvViewer.ReportSource, ReportDocument).DataSource.Tables("Airstrips")
