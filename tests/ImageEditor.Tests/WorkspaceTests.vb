@@ -160,6 +160,10 @@ Public Class WorkspaceTests
         Assert.IsType(Of ImageEditor.Images.Line)(ws.Images(0))
         Assert.True(ws.Images(0).IsSelected)
         Assert.IsType(Of SelectPositionSizeTool)(ws.CurrentTool)
+
+        ' A pointed line whose ends meet (a drag back to its start) still paints.
+        ws.Images.Add(New ImageEditor.Images.LineDirectional(New Point(50, 50), New Point(50, 50)))
+        Assert.NotNull(ws.CreateReportBitmap().Bitmap)
     End Sub
 
     <Fact>
@@ -182,6 +186,11 @@ Public Class WorkspaceTests
         Assert.True(objA.IsSelected)
         Assert.False(objB.IsSelected)
         Assert.False(objC.IsSelected)
+
+        ' Zoomed in, a corner set is the corner shown.
+        ws.ZoomLevel = 2
+        objC.Location = New Point(300, 100)
+        Assert.Equal(New Point(300, 100), objC.Location)
     End Sub
 
     <Fact>

@@ -33,7 +33,11 @@ Namespace Images
 			objStream = objAssembly.GetManifestResourceStream(objAssembly.GetName().Name & "." & strResourceName)
 			objAssembly = Nothing
 
-			objImage = New System.Drawing.Bitmap(objStream)
+			' A bitmap read from a stream needs that stream for its lifetime, so a copy is kept and
+			' the stream closed.
+			Using objLoaded As New System.Drawing.Bitmap(objStream)
+				objImage = New System.Drawing.Bitmap(objLoaded)
+			End Using
 			objStream.Close()
 			Return objImage
 		End Function

@@ -45,10 +45,11 @@ Namespace Images
 
       ' The fill uses the same tension of 0.8 so that it matches the outline. FillClosedCurve
       ' takes the fill mode before the tension, unlike DrawClosedCurve.
-      objGraphics.DrawClosedCurve(objPaintArgs.LinePen, stPoints, 0.8F, Drawing2D.FillMode.Alternate)
+      ' The fill goes first, so the outline is drawn whole over it.
       If objPaintArgs.FillBrushEnabled Then
         objGraphics.FillClosedCurve(objPaintArgs.FillBrush, stPoints, Drawing2D.FillMode.Alternate, 0.8F)
       End If
+      objGraphics.DrawClosedCurve(objPaintArgs.LinePen, stPoints, 0.8F, Drawing2D.FillMode.Alternate)
     End Sub
 
     Public Overrides Function Copy() As Image

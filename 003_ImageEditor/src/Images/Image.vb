@@ -440,9 +440,8 @@ Namespace Images
       Set(ByVal Value As Point)
         With Location
           ' Moves by the gap between the new and current corner. Translate adds to Translation,
-          ' which ApplyTransformations multiplies by ZoomLevel, so the corner lands exactly on
-          ' Value at zoom 1.
-          Translate(Value.X - .X, Value.Y - .Y)
+          ' which ApplyTransformations multiplies by ZoomLevel, so the gap is divided by it.
+          Translate(CInt((Value.X - .X) / ZoomLevel), CInt((Value.Y - .Y) / ZoomLevel))
         End With
       End Set
     End Property

@@ -42,6 +42,8 @@ Namespace Images
       ' from (0,0) to (0,10) gives 0, then 180 is added, and the head points down onto the end
       ' point.
       sngAngle = RadiansToDegrees(CSng(Math.Atan(dblH / dblV)))
+      ' A line whose ends coincide gives 0 / 0, which is NaN: its head points down.
+      If Single.IsNaN(sngAngle) Then sngAngle = 0
 
       If dblV >= 0 Then sngAngle += 180
 
@@ -55,6 +57,7 @@ Namespace Images
       objGraphics.DrawPolygon(objPaintArgs.LinePen, stArrow)
       ' Filled with the line brush, so the head takes the line colour whatever FillColor is.
       objGraphics.FillPolygon(objPaintArgs.LineBrush, stArrow)
+      objMatrix.Dispose()
 
     End Sub
 

@@ -72,6 +72,7 @@ Namespace Images
 			objGraphics.Transform = stTransform
                ' Drawn at the origin because the transform already carries the placement.
                objGraphics.DrawImage(Me.pobjBitmapImage, 0, 0)
+               stTransform.Dispose()
            End Sub
 
            ''' <summary>

@@ -29,13 +29,11 @@ Namespace Images
       Dim stPoints() As Point
 
       stPoints = TransformedPoints()
-      objGraphics.DrawPolygon(objPaintArgs.LinePen, stPoints)
-
       If objPaintArgs.FillBrushEnabled Then
-        ' The fill is painted after the outline, so it covers the part of the outline that lies
-        ' inside the polygon.
+        ' The fill is painted before the outline, so the outline is drawn whole over it.
         objGraphics.FillPolygon(objPaintArgs.FillBrush, stPoints)
       End If
+      objGraphics.DrawPolygon(objPaintArgs.LinePen, stPoints)
 
     End Sub
 

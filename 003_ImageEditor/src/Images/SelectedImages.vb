@@ -107,6 +107,7 @@ Namespace Images
             End If
             ' Removing an image that is not in the selection does nothing.
             pobjItems.Remove(objImage)
+            pobjParent.Invalidate()
         End Sub
         ''' <summary>
         ''' Clears the entire selection.

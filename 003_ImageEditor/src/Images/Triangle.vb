@@ -31,12 +31,13 @@ Namespace Images
       Dim stPoints() As Point
 
       stPoints = TransformedPoints()
-      ' DrawPolygon closes the shape back to the first point, so three points are enough.
-      objGraphics.DrawPolygon(objPaintArgs.LinePen, stPoints)
-
+      ' The fill goes first, so the outline is drawn whole over it.
       If objPaintArgs.FillBrushEnabled Then
         objGraphics.FillPolygon(objPaintArgs.FillBrush, stPoints)
       End If
+
+      ' DrawPolygon closes the shape back to the first point, so three points are enough.
+      objGraphics.DrawPolygon(objPaintArgs.LinePen, stPoints)
     End Sub
 
     Public Overrides Function Copy() As Image

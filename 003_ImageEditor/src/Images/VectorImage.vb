@@ -149,7 +149,7 @@ Namespace Images
       ' Writes the results back into stPoints. Pass a copy to keep the stored points intact.
       objTransform.TransformPoints(stPoints)
 
-      objTransform = Nothing
+      objTransform.Dispose()
     End Sub
 
 
