@@ -334,7 +334,11 @@ Public Class Airstrip
                 Dim objMemoryStream As New MemoryStream(pbytSatelliteImage)
                 objMemoryStream.Position = 0
 
-                pobjSatelliteImage = New Bitmap(objMemoryStream)
+                ' A bitmap read from a stream needs that stream for its lifetime, so a copy is
+                ' kept and the stream closed.
+                Using objDecoded As New Bitmap(objMemoryStream)
+                    pobjSatelliteImage = New Bitmap(objDecoded)
+                End Using
                 objMemoryStream.Close()
             End If
 
@@ -727,7 +731,8 @@ Public Class AirstripRunway
     ''' deleted object again by its ID.
     ''' </summary>
     Public Sub ImageClear()
-        Me.ParentRunways.ParentAirstrip.VisualObjects.Delete(Me.pobjVisualObject.Image)
+        ' Image loads the object first when the runway was read from the database.
+        Me.ParentRunways.ParentAirstrip.VisualObjects.Delete(Me.Image)
 
         pobjVisualObject = Nothing
         pintVisualObjectID = 0
@@ -964,13 +969,19 @@ End Class
     End Sub
 
     ''' <summary>
-    ''' Child rows are deleted before the airstrip row, within one transaction.
+    ''' Child rows are deleted before the airstrip row, within one transaction that a failure
+    ''' rolls back.
     ''' </summary>
     Public Sub Delete(ByRef objAirstrip As Airstrip)
         ParentDatabase.Transactions.Begin()
-        objAirstrip.DeleteChildObjects()
+        Try
+            objAirstrip.DeleteChildObjects()
 
-        MyBase.ObjectDelete(objAirstrip)
+            MyBase.ObjectDelete(objAirstrip)
+        Catch
+            ParentDatabase.Transactions.Rollback()
+            Throw
+        End Try
         ParentDatabase.Transactions.Commit()
     End Sub
 

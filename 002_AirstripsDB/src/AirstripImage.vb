@@ -87,5 +87,8 @@ Public MustInherit Class AirstripImage
             ' This is Ok as we seem to be getting these exceptions when the user clicks
             ' on a border
         End Try
+        objTransform.Dispose()
+        objBrush.Dispose()
+        objFont.Dispose()
     End Sub
 End Class

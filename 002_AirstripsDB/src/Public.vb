@@ -253,6 +253,7 @@ Public Class Coordinate
         End If
 
         If objCoordinate1.IsNull And objCoordinate2.IsNull Then Return True
+        If objCoordinate1.IsNull Or objCoordinate2.IsNull Then Return False
 
         Return (objCoordinate1.Degrees = objCoordinate2.Degrees) And (objCoordinate1.Minutes = objCoordinate2.Minutes) And (objCoordinate1.Direction = objCoordinate2.Direction)
     End Function

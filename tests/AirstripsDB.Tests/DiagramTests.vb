@@ -102,8 +102,9 @@ Public Class DiagramTests
         Assert.IsAssignableFrom(Of TextualImage)(objImages(1))
         Assert.IsType(Of ImageEditor.Images.Rectangle)(objImages(3))
 
-        ' A runway image cleared from its runway is gone too.
+        ' A runway image cleared from its runway is gone too, also straight after loading.
         Assert.True(objAirstrip.Runways(0).ImageIsSet)
+        objAirstrip = Reload("Diagram Strip")
         objAirstrip.Runways(0).ImageClear()
         objAirstrip.Save()
         objAirstrip = Reload("Diagram Strip")

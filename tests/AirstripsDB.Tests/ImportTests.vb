@@ -69,6 +69,7 @@ Public Class ImportTests
         Assert.Equal(dtInspection, objAirstrip.LastInspectionDate)
         Assert.Equal("S33 52.5", objAirstrip.Location.Latitude.ToString)
         Assert.Equal("E151 12.5", objAirstrip.Location.Longitude.ToString)
+        Assert.True(objAirstrip.Location.Latitude <> Coordinate.Null)
         With objAirstrip.Runways(0)
             Assert.Equal(9, .Direction.Direction1)
             Assert.Equal(New Short() {1200, 30, 90}, New Short() {.Length, .Width, .StripWidth})
