@@ -20,22 +20,17 @@ Public Class ColumnsRestore
 		' The per-application key is opened for writing, and created if it is missing.
 		strKey = "Software\Obdero\" & strApplicationName & "\ColumnWidths\"
 
-		If (Microsoft.Win32.Registry.CurrentUser.OpenSubKey(strKey, True) Is Nothing) Then
-			Return Key(Microsoft.Win32.Registry.CurrentUser.CreateSubKey(strKey), objListView)
-		Else
-			Return Key(Microsoft.Win32.Registry.CurrentUser.OpenSubKey(strKey, True), objListView)
-		End If
+		Using objApplicationKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(strKey)
+			Return Key(objApplicationKey, objListView)
+		End Using
 	End Function
 
 	Private Function Key(ByVal objRootKey As Microsoft.Win32.RegistryKey, ByVal objListView As ListView) As Microsoft.Win32.RegistryKey
 		Dim strName As String
 
 		strName = objListView.Name
-		If (objRootKey.OpenSubKey(strName, True) Is Nothing) Then
-			Return objRootKey.CreateSubKey(strName)
-		Else
-			Return objRootKey.OpenSubKey(strName, True)
-		End If
+		Key = objRootKey.OpenSubKey(strName, True)
+		If (Key Is Nothing) Then Key = objRootKey.CreateSubKey(strName)
 	End Function
 
 #End Region

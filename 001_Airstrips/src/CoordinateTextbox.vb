@@ -21,8 +21,8 @@ Public Class CoordinateTextbox
     Private pstrMinutes As String
     Private pstrSeconds As String
     ''' <summary>
-    ''' The constructor fills the field strings using this initial value. Setting Type later does
-    ''' not run SetToDefaults again.
+    ''' The constructor fills the field strings using this initial value. Setting Type later runs
+    ''' SetToDefaults again, so the fields take that type's direction and widths.
     ''' </summary>
     Private peType As Types = Types.Longitude
 
@@ -42,6 +42,7 @@ Public Class CoordinateTextbox
         End Get
         Set(ByVal value As Types)
             peType = value
+            SetToDefaults()
         End Set
     End Property
 

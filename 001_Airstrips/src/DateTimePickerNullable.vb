@@ -37,6 +37,8 @@ Public Class DateTimePickerNullable
         If e.KeyCode = Keys.Delete Or e.KeyCode = Keys.Back Then
             CustomFormat = " "
             Invalidate()
+            ' The base raises ValueChanged without leaving the empty state, as the override would.
+            MyBase.OnValueChanged(EventArgs.Empty)
         End If
         MyBase.OnKeyUp(e)
     End Sub

@@ -39,11 +39,8 @@ Public Class FormRestore
         Dim strKey As String
         strKey = "FormRestore\" + strFormName
         ' The subkey is created on first use.
-        If objRootKey.OpenSubKey(strKey, True) Is Nothing Then
-            Return objRootKey.CreateSubKey(strKey)
-        Else
-            Return objRootKey.OpenSubKey(strKey, True)
-        End If
+        GetKey = objRootKey.OpenSubKey(strKey, True)
+        If GetKey Is Nothing Then GetKey = objRootKey.CreateSubKey(strKey)
     End Function
 
     Private Sub Restore()
@@ -98,7 +95,8 @@ Public Class FormRestore
     End Sub
 
     Private Sub Save()
-        pobjKey.SetValue("WindowState", CType(pfrmForm.WindowState, Integer))
+        ' A minimized form keeps the state saved before, so it never opens minimized.
+        If pfrmForm.WindowState <> FormWindowState.Minimized Then pobjKey.SetValue("WindowState", CType(pfrmForm.WindowState, Integer))
         ' Bounds are saved only in the Normal state. After closing maximized, the earlier
         ' normal bounds stay in the key.
         If pfrmForm.WindowState = FormWindowState.Normal Then
@@ -118,6 +116,11 @@ Public Class FormRestore
     Private Sub pfrmForm_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles pfrmForm.Closed
         ' Saving happens on Closed, so the values written reflect the form as it closes.
         Save()
+    End Sub
+
+    Private Sub pfrmForm_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles pfrmForm.Disposed
+        ' Held until the form is gone, since a form closed and shown again saves once more.
+        pobjKey.Close()
     End Sub
 #End Region
 

@@ -31,11 +31,8 @@ Friend MustInherit Class RegistrySettingsBase
 	''' </summary>
 	Protected ReadOnly Property GetSubKey(ByVal strName As String) As RegistryKey
 		Get
-			If (pobjKey.OpenSubKey(strName, True) Is Nothing) Then
-				Return pobjKey.CreateSubKey(strName)
-			Else
-				Return pobjKey.OpenSubKey(strName, True)
-			End If
+			GetSubKey = pobjKey.OpenSubKey(strName, True)
+			If (GetSubKey Is Nothing) Then GetSubKey = pobjKey.CreateSubKey(strName)
 		End Get
 	End Property
 
@@ -57,11 +54,8 @@ Friend MustInherit Class RegistrySettingsBase
 			objHive = Registry.CurrentUser
 		End If
 
-		If (objHive.OpenSubKey(strKey, True) Is Nothing) Then
-			pobjKey = objHive.CreateSubKey(strKey)
-		Else
-			pobjKey = objHive.OpenSubKey(strKey, True)
-		End If
+		pobjKey = objHive.OpenSubKey(strKey, True)
+		If (pobjKey Is Nothing) Then pobjKey = objHive.CreateSubKey(strKey)
 	End Sub
 
 End Class

@@ -37,6 +37,7 @@ Public MustInherit Class ReportViewer
 
     ' Modal, so Show returns only after the viewer closes.
     frmReportViewer.ShowDialog()
+    frmReportViewer.Dispose()
 
   End Sub
 

@@ -62,11 +62,11 @@ Friend Class TextBoxNumericInput
 				e.Handled = True
 			End If
 		ElseIf (e.KeyChar = pschNumberDecimalSeparator) Then
-			' Rejected unless decimal input was allowed.
-			e.Handled = Not pbAllowDecimalInput
+			' Rejected unless decimal input was allowed, and then only once.
+			e.Handled = Not pbAllowDecimalInput OrElse CType(sender, TextBox).Text.IndexOf(pschNumberDecimalSeparator) <> -1
 		Else
-			'Numbers, delete key, and backspace key are OK
-			e.Handled = Not (Char.IsDigit(e.KeyChar) Or (e.KeyChar = Convert.ToChar(Keys.Back)) Or (e.KeyChar = Convert.ToChar(Keys.Delete)))
+			'Numbers and the backspace key are OK (the delete key raises no KeyPress)
+			e.Handled = Not (Char.IsDigit(e.KeyChar) Or (e.KeyChar = Convert.ToChar(Keys.Back)))
 		End If
 	End Sub
 

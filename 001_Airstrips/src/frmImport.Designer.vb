@@ -90,7 +90,7 @@ Partial Class frmImport
         '
         'dlgOpen
         '
-        Me.dlgOpen.DefaultExt = "*.dat"
+        Me.dlgOpen.DefaultExt = "dat"
         Me.dlgOpen.Filter = "Strips3 Data File|strips3.dat|Data File|*.dat"
         Me.dlgOpen.InitialDirectory = "C:\Strips"
         '

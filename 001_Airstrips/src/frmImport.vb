@@ -6,6 +6,7 @@ Public Class frmImport
   Private WithEvents pobjImporter As IImporter
   Private pbIsRunning As Boolean
   Private pbCancelled As Boolean
+  Private pbFailed As Boolean
 
 #End Region
 
@@ -38,8 +39,9 @@ Public Class frmImport
       ' Start import processing
       ImportStarted()
 
-      Dim thImportThread As New Threading.Thread(New Threading.ThreadStart(AddressOf ImportThread))
-      thImportThread.Start()
+      ' The path is handed to the worker, which must not read the text box itself.
+      Dim thImportThread As New Threading.Thread(New Threading.ParameterizedThreadStart(AddressOf ImportThread))
+      thImportThread.Start(txtSourceFilePath.Text)
 
       ' Pump messages while the worker runs: the importer events call Invoke, which waits for this
       ' thread, so blocking here would deadlock. It also lets the Cancel button and Escape key be
@@ -56,11 +58,13 @@ Public Class frmImport
     End If
   End Sub
 
-  Private Sub ImportThread()
+  Private Sub ImportThread(ByVal objSourceFilePath As Object)
     Try
-      pobjImporter = AirstripDatabaseWrapper.AirstripsDB.Importer(txtSourceFilePath.Text)
-      pobjImporter.Start()
+      pobjImporter = AirstripDatabaseWrapper.AirstripsDB.Importer(CStr(objSourceFilePath))
+      ' A cancel made before the importer existed is honoured here.
+      If Not pbCancelled Then pobjImporter.Start()
     Catch ex As Exception
+      pbFailed = True
       ' Routed through the event handler so the failure is marshalled onto the UI thread like
       ' other messages.
       Call pobjImporter_Progress("An error occurred. " & ex.Message & " " & ex.StackTrace, IImporter.ProgressType.Error)
@@ -87,15 +91,17 @@ Public Class frmImport
     btnSelectFile.Enabled = True
     btnCancel.Text = "Close"
 
+    ' A failure has already been logged, so it is not reported as completed.
     If pbCancelled = True Then
       Call Progress_("Import Cancelled", IImporter.ProgressType.Warning)
-    Else
+    ElseIf Not pbFailed Then
       Call Progress_("Import Completed", IImporter.ProgressType.Information)
     End If
 
     pbIsRunning = False
-    ' Reset so the next import starts without a stale cancel.
+    ' Reset so the next import starts without a stale cancel or failure.
     pbCancelled = False
+    pbFailed = False
   End Sub
 
 #End Region
@@ -132,7 +138,7 @@ Public Class frmImport
     If pbIsRunning = True Then
       ' The worker keeps running until the importer stops; the flag makes ImportCompleted log a
       ' cancel instead of a success.
-      pobjImporter.Cancel()
+      If pobjImporter IsNot Nothing Then pobjImporter.Cancel()
       pbCancelled = True
     Else
       Me.Close()

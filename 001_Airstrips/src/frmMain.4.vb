@@ -777,6 +777,7 @@ Partial Public Class frmMain
                 tbrAirstripEditor.CurrentTool = New ImageEditor.Tools.SelectPositionSizeTool()
                 Cursor.Current = Cursors.Default
             End If
+            Find.Dispose()
         End If
 
     End Sub

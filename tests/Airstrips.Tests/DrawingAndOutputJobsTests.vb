@@ -275,7 +275,7 @@ Partial Public Class AirstripsTests
 
     ''' <summary>
     ''' Job 16: a dialog's size and its list's column widths are kept when it closes and restored
-    ''' the next time it opens.
+    ''' the next time it opens; one closed minimized opens as it was before.
     ''' </summary>
     <Fact>
     Public Sub WindowSizeAndListColumnsAreRememberedBetweenOpenings()
@@ -291,10 +291,18 @@ Partial Public Class AirstripsTests
         Dim intRestored() As Integer = Nothing
         ShowDialogAndDo(frmSecond, Sub()
                                        intRestored = {frmSecond.Width, frmSecond.lvwAirstips.Columns(1).Width}
+                                       frmSecond.WindowState = FormWindowState.Minimized
                                        frmSecond.Close()
                                    End Sub)
+        Dim frmThird As New Global.Airstrips.frmFind
+        Dim eState As FormWindowState
+        ShowDialogAndDo(frmThird, Sub()
+                                      eState = frmThird.WindowState
+                                      frmThird.Close()
+                                  End Sub)
 
         Assert.Equal({intWidth, intWidth \ 5}, intRestored)
+        Assert.Equal(FormWindowState.Normal, eState)
     End Sub
 
 End Class

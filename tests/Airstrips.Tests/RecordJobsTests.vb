@@ -195,6 +195,9 @@ Partial Public Class AirstripsTests
                 frm.txtOwnerPhone.Text = "0712345678"
                 frm.txtReferenceDistance.Text = "12"
                 frm.txtComments.Text = "Soft after rain"
+                ' An inspection date cleared with Delete.
+                frm.dtpLastInspectionDate.Value = New Date(2008, 5, 12)
+                GetType(DateTimePicker).GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.dtpLastInspectionDate, {New KeyEventArgs(Keys.Delete)})
                 objTitles.Add(TitleWait(frm, "Airstrips - Charlie Plains*"))
                 frm.btnSave.PerformClick()
                 objTitles.Add(TitleWait(frm, "Airstrips - Charlie Plains"))
@@ -212,6 +215,7 @@ Partial Public Class AirstripsTests
                      {objSaved.Abbreviation, objSaved.Category, objSaved.WorldAeronauticalChartName, objSaved.LastInspectionBy, objSaved.Runways(0).Slope, objSaved.Contact.Name, objSaved.Owner.PhoneNumber, objSaved.Comments})
         Assert.Equal({1200, 800, 30, 12}, {CInt(objSaved.Elevation), CInt(objSaved.Runways(0).Length), CInt(objSaved.Runways(1).Width), CInt(objSaved.Reference.Distance)})
         Assert.True(objSaved.Fuel)
+        Assert.False(objSaved.LastInspectionDateIsSet)
         Assert.Equal(2, AirstripsDatabase.Instance.Airstrips.Count)
     End Sub
 
