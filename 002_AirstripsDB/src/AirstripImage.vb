@@ -1,4 +1,3 @@
-Imports ImageEditor.DrawingUtilities.DrawingUtilities
 Imports ImageEditor.Images
 
 ''' <summary>
