@@ -3,8 +3,6 @@ Option Strict On
 Imports System
 Imports System.IO
 
-Imports ImageEditor.Managers
-Imports ImageEditor.Objects
 Imports ImageEditor.Tools
 
 Partial Public Class frmMain

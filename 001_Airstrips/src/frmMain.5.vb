@@ -1,5 +1,4 @@
 Imports DatabaseObjects
-Imports DatabaseObjects.Diagnostics
 Imports System.IO
 Imports AirstripsDB
 
