@@ -10,8 +10,8 @@ Namespace [Handles]
 
 		Private Const pcintHandleWidth As Integer = 6
 		Private Const pcintHandleHeight As Integer = 6
-		Private Shared psstHandleForeColor As Pen = Pens.Black
-		Private Shared psstHandleFillColor As Brush = Brushes.Blue
+		Private Shared psobjHandleForePen As Pen = Pens.Black
+		Private Shared psobjHandleFillBrush As Brush = Brushes.Blue
 
 		Private peEdges As Edge
 
@@ -33,11 +33,11 @@ Namespace [Handles]
 			stBoundsRectangle = objAssociatedImage.Bounds
 			For Each objHandle In Items
 				stRect = objHandle.Rectangle(stBoundsRectangle)
-				objGraphics.DrawRectangle(psstHandleForeColor, stRect)
+				objGraphics.DrawRectangle(psobjHandleForePen, stRect)
 				' The outline is always drawn. The fill is added only when the image can be
 				' resized, so images that cannot be resized show hollow grips.
 				If objAssociatedImage.CanSize Then
-					objGraphics.FillRectangle(psstHandleFillColor, stRect)
+					objGraphics.FillRectangle(psobjHandleFillBrush, stRect)
 				End If
 			Next objHandle
 		End Sub

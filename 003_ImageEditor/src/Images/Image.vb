@@ -358,7 +358,7 @@ Namespace Images
     ''' ZOrder will increase by 1
     ''' </summary>
     Public Sub BringForward()
-      Dim lngPosition As Integer
+      Dim intPosition As Integer
 
       EnsureParentSet()
       If Me.CanBringForward = False Then Exit Sub
@@ -366,11 +366,11 @@ Namespace Images
       ' The position is read before removal. The list is then one shorter, so inserting at the old
       ' index + 1 puts the image just past the one that was above it. Example: A,B,C moving A
       ' gives B,A,C.
-      lngPosition = OrdinalPosition
+      intPosition = OrdinalPosition
 
       With pobjParentWorkspace.Images
         .RemoveNoDeselect(Me)
-        .Insert(lngPosition + 1, Me)
+        .Insert(intPosition + 1, Me)
       End With
 
     End Sub
@@ -404,18 +404,18 @@ Namespace Images
     ''' one place earlier than before
     ''' </summary>
     Public Sub SendBackwards()
-      Dim lngPosition As Integer
+      Dim intPosition As Integer
 
       EnsureParentSet()
       If CanSendBackwards = False Then Exit Sub
 
       ' Example: A,B,C moving C (index 2) removes it, leaving A,B, then inserts at 1, giving
       ' A,C,B.
-      lngPosition = OrdinalPosition
+      intPosition = OrdinalPosition
 
       With pobjParentWorkspace.Images
         .RemoveNoDeselect(Me)
-        .Insert(lngPosition - 1, Me)
+        .Insert(intPosition - 1, Me)
       End With
     End Sub
 

@@ -39,7 +39,7 @@ Namespace Images
 			Dim intWidth As Integer
 			Dim intHeight As Integer
 			Dim g As System.Drawing.Graphics
-			Dim stTransform As System.Drawing.Drawing2D.Matrix
+			Dim objTransform As System.Drawing.Drawing2D.Matrix
 			Dim stCenterPoint As Point
 
                ' The cache is re-rendered only when it is missing or either effective scale has
@@ -63,16 +63,16 @@ Namespace Images
                    g.DrawImage(Me.pobjMetaFile, 0, 0, Me.pobjBitmapImage.Width, Me.pobjBitmapImage.Height)
                    g.Dispose()
                End If
-               stTransform = New System.Drawing.Drawing2D.Matrix
+               objTransform = New System.Drawing.Drawing2D.Matrix
                ' Rotation is about the cached bitmap's centre, then the translation scaled by
                ' zoom is added. Append keeps the steps in that order.
                stCenterPoint = RectangleCenter(Me.pobjBitmapImage.Size)
-               stTransform.RotateAt(Me.Rotation, stCenterPoint, System.Drawing.Drawing2D.MatrixOrder.Append)
-			stTransform.Translate(Me.Translation.X * Me.ZoomLevel, Me.Translation.Y * Me.ZoomLevel, System.Drawing.Drawing2D.MatrixOrder.Append)
-			objGraphics.Transform = stTransform
+               objTransform.RotateAt(Me.Rotation, stCenterPoint, System.Drawing.Drawing2D.MatrixOrder.Append)
+			objTransform.Translate(Me.Translation.X * Me.ZoomLevel, Me.Translation.Y * Me.ZoomLevel, System.Drawing.Drawing2D.MatrixOrder.Append)
+			objGraphics.Transform = objTransform
                ' Drawn at the origin because the transform already carries the placement.
                objGraphics.DrawImage(Me.pobjBitmapImage, 0, 0)
-               stTransform.Dispose()
+               objTransform.Dispose()
            End Sub
 
            ''' <summary>
