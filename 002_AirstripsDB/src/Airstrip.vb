@@ -86,7 +86,7 @@ Public Class Airstrip
     ''' </summary>
     Public ReadOnly Property AbbreviationIsUnique() As Boolean
         Get
-            Dim objResult As Boolean = True
+            Dim bResult As Boolean = True
             Dim objSQLSelect As New SQLSelect
 
             objSQLSelect.Fields.Add("AirstripID")
@@ -101,7 +101,7 @@ Public Class Airstrip
                 ' Any row whose ID differs from this object's DistinctValue makes the
                 ' abbreviation a duplicate. The loop stops at the first such row.
                 If Not objIDataReader.Item(0).Equals(Me.DistinctValue) Then
-                    objResult = False
+                    bResult = False
                     Exit While
                 End If
             End While
@@ -110,7 +110,7 @@ Public Class Airstrip
 
             ParentDatabase.Connection.Finished()
 
-            Return objResult
+            Return bResult
         End Get
     End Property
 
@@ -589,18 +589,18 @@ Public Class Airstrip
     ''' Examples: True with "Faded" gives "Yes. Faded". False with an empty comment gives "No.".
     ''' </summary>
     Private Function FlagAndCommentsConcatenate(ByVal bFlag As Boolean, ByVal strComments As String) As String
-        Dim objFlagDescription As String
+        Dim strFlagDescription As String
 
         If bFlag Then
-            objFlagDescription = "Yes."
+            strFlagDescription = "Yes."
         Else
-            objFlagDescription = "No."
+            strFlagDescription = "No."
         End If
         If Not strComments = String.Empty Then
-            objFlagDescription = objFlagDescription & " " & strComments
+            strFlagDescription = strFlagDescription & " " & strComments
         End If
 
-        Return objFlagDescription
+        Return strFlagDescription
     End Function
 
 End Class
@@ -946,11 +946,11 @@ End Class
     ''' Enumerates a copy of the two slots, in slot order.
     ''' </summary>
     Private Function GetEnumerator() As System.Collections.Generic.IEnumerator(Of AirstripRunway) Implements System.Collections.Generic.IEnumerable(Of AirstripRunway).GetEnumerator
-        Dim res As New List(Of AirstripRunway)
+        Dim objRunways As New List(Of AirstripRunway)
         For Each objAirstripRunway As AirstripRunway In pobjItems
-            res.Add(objAirstripRunway)
+            objRunways.Add(objAirstripRunway)
         Next
-        Return res.GetEnumerator()
+        Return objRunways.GetEnumerator()
     End Function
 
     Private Function IEnumerable_GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator

@@ -722,11 +722,11 @@ Class Strip3Import
     ''' </summary>
     Private Function ExtractInteger(ByVal strValue As String) As String
         Dim strInteger As String = String.Empty
-        Dim objChar As Char
+        Dim chCharacter As Char
 
-        For Each objChar In strValue
-            If Not Char.IsDigit(objChar) Then Exit For
-            strInteger &= objChar
+        For Each chCharacter In strValue
+            If Not Char.IsDigit(chCharacter) Then Exit For
+            strInteger &= chCharacter
         Next
 
         Return strInteger
