@@ -70,7 +70,6 @@ Namespace Images
     ''' <returns>a new point that would be the top-left corner of a rectangle containing all the supplied 
     ''' points.  the point may not be present in the supplied set of points</returns>
     Private Function TopLeftCorner(ByVal stPoints() As Point) As Point
-      Dim stNewLocation As Point
       Dim intX As Integer = Int32.MaxValue
       Dim intY As Integer = Int32.MaxValue
       Dim stPoint As Point
@@ -84,9 +83,7 @@ Namespace Images
         End If
       Next
 
-      stNewLocation = New Point(intX, intY)
-
-      Return stNewLocation
+      Return New Point(intX, intY)
     End Function
 
     ''' <summary>
