@@ -1,6 +1,10 @@
 Imports DatabaseObjects
 Imports System.IO
 Imports AirstripsDB
+Imports System.Windows.Forms
+Imports System.Data.SqlClient
+Imports CrystalDecisions.Shared
+Imports CrystalDecisions.CrystalReports.Engine
 
 Partial Public Class frmMain
   Inherits System.Windows.Forms.Form
