@@ -463,7 +463,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Handles runway 0's direction box.
     ''' </summary>
-    Private Sub txtRunway1Direction_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtRunway0Direction.LostFocus
+    Private Sub txtRunway0Direction_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtRunway0Direction.LostFocus
 
         AirstripRunwayImageUpdate(0, cmbRunway0Surfaces.Text)
 
@@ -564,7 +564,7 @@ Partial Public Class frmMain
         objRunway = Nothing
 
     End Sub
-    Private Sub txtRunway1Direction_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtRunway0Direction.TextChanged
+    Private Sub txtRunway0Direction_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtRunway0Direction.TextChanged
 
         pobjAirstrip.Runways(0).Direction = txtRunway0Direction.Value
 
@@ -572,12 +572,12 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Handles runway 1's direction box.
     ''' </summary>
-    Private Sub txtRunway2Direction_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtRunway1Direction.LostFocus
+    Private Sub txtRunway1Direction_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtRunway1Direction.LostFocus
 
         AirstripRunwayImageUpdate(1, cmbRunway1Surfaces.Text)
 
     End Sub
-    Private Sub txtRunway2Direction_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtRunway1Direction.TextChanged
+    Private Sub txtRunway1Direction_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtRunway1Direction.TextChanged
 
         pobjAirstrip.Runways(1).Direction = txtRunway1Direction.Value
 
