@@ -13,10 +13,10 @@ Public Class Startup
 
             ' Only the last command-line argument is used as the data folder, and any earlier
             ' ones are ignored.
-            Dim nameValueCollection = New List(Of String)(strArguments)
+            Dim objArguments = New List(Of String)(strArguments)
 
-            If nameValueCollection.Count > 0 Then 'Last path is what counts
-                strDatabasePath = nameValueCollection.Last
+            If objArguments.Count > 0 Then 'Last path is what counts
+                strDatabasePath = objArguments.Last
             End If
 
             'If path is not Folder or folder Does Not exist
