@@ -101,12 +101,12 @@ Public Class FormRestore
         ' normal bounds stay in the key.
         If pfrmForm.WindowState = FormWindowState.Normal Then
             If Me.peRestoreType And Type.Position Then
-                pobjKey.SetValue("Top", CType(pfrmForm.Top, Integer))
-                pobjKey.SetValue("Left", CType(pfrmForm.Left, Integer))
+                pobjKey.SetValue("Top", pfrmForm.Top)
+                pobjKey.SetValue("Left", pfrmForm.Left)
             End If
             If Me.peRestoreType And Type.Size Then
-                pobjKey.SetValue("Width", CType(pfrmForm.Width, Integer))
-                pobjKey.SetValue("Height", CType(pfrmForm.Height, Integer))
+                pobjKey.SetValue("Width", pfrmForm.Width)
+                pobjKey.SetValue("Height", pfrmForm.Height)
             End If
         End If
     End Sub
