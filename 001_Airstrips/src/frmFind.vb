@@ -155,8 +155,7 @@ Public Class frmFind
 #Region " Keypress "
 
     Private Sub lvwAirstips_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles lvwAirstips.KeyPress
-        ' Character 13 is the Enter key.
-        If e.KeyChar = Convert.ToChar(13) Then
+        If e.KeyChar = Convert.ToChar(Keys.Enter) Then
             AirstripOpen()
         End If
     End Sub
@@ -184,7 +183,7 @@ Public Class frmFind
     End Sub
 
     Private Sub txtSearch_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtSearch.KeyPress
-        If e.KeyChar = Convert.ToChar(13) Then
+        If e.KeyChar = Convert.ToChar(Keys.Enter) Then
             Search()
         End If
     End Sub
@@ -194,7 +193,7 @@ Public Class frmFind
     End Sub
 
     Private Sub cmbSearchTypes_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles cmbSearchTypes.KeyPress
-        If e.KeyChar = Convert.ToChar(13) Then
+        If e.KeyChar = Convert.ToChar(Keys.Enter) Then
             Search()
         End If
     End Sub

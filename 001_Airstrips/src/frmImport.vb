@@ -146,8 +146,8 @@ Public Class frmImport
   End Sub
 
   Private Sub frmImport_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
-    ' Character 27 is Escape; KeyPreview lets the form see it first.
-    If e.KeyChar = Convert.ToChar(27) Then
+    ' KeyPreview lets the form see Escape first.
+    If e.KeyChar = Convert.ToChar(Keys.Escape) Then
       Cancel()
     End If
   End Sub
