@@ -154,7 +154,7 @@ End Class
 Public Module ListExtensionMethod
 
     ''' <summary>
-    ''' [ListExtensionMethod]Tries To remove an item And reports success Or failure
+    ''' Tries to remove an item and reports success or failure.
     ''' </summary>
     Public Function TryRemove(ByVal list As List(Of String), ByVal item As String) As Boolean
         ' Remove takes only the first match, using case-sensitive string equality. When the
