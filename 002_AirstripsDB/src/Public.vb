@@ -618,7 +618,7 @@ Class Strip3Import
                     objAirstrip = AirstripsDatabase.Instance.Airstrips.Add()
                     objAirstrip.Name = objRecord.Name
                     ' The abbreviation keeps at most the first 4 characters of the area.
-                    objAirstrip.Abbreviation = StringLimit(objRecord.Area, 4)
+                    objAirstrip.Abbreviation = StringLimit(objRecord.Area, Options.AirstripAbbreviationMaxLength)
                     objAirstrip.Category = objRecord.Category
                     ' The property is passed ByRef and copied back, so an unparseable date sets
                     ' Date.MinValue instead of throwing.
