@@ -180,7 +180,7 @@ Namespace Tools
 				Next
 				If pobjCurrentToolItem IsNot Nothing Then pobjCurrentToolItem.Checked = False
 				pobjWorkspace.CurrentTool = Value
-				pobjCurrentToolItem = (objItem)
+				pobjCurrentToolItem = objItem
 				pobjCurrentToolItem.Checked = True
 			End Set
 		End Property
