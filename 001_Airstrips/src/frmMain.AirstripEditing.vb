@@ -50,30 +50,30 @@ Partial Public Class frmMain
 
         ' MaxLength limits only what the user types; text assigned by AirstripLoad is not
         ' truncated.
-        txtName.MaxLength = 50
-        txtWACNumber.MaxLength = 4
-        txtWACName.MaxLength = 20
-        cmbCategory.MaxLength = 20
-        txtAbbreviation.MaxLength = 4
-        txtRunway0Slope.MaxLength = 35
-        txtRunway1Slope.MaxLength = 35
-        cmbRunway0Surfaces.MaxLength = 20
-        cmbRunway1Surfaces.MaxLength = 20
-        txtWindsock.MaxLength = 50
-        txtMarkers.MaxLength = 50
-        txtLighting.MaxLength = 50
-        txtFuel.MaxLength = 50
-        txtLastInspectionBy.MaxLength = 30
-        txtContactName.MaxLength = 30
-        txtContactPhone.MaxLength = 15
-        txtContactMobile.MaxLength = 15
-        txtContactFax.MaxLength = 15
-        txtOwnerName.MaxLength = 30
-        txtOwnerPhone.MaxLength = 15
-        txtOwnerMobile.MaxLength = 15
-        txtOwnerFax.MaxLength = 15
-        cmbState.MaxLength = 5
-        txtReferenceTrack.MaxLength = 18
+        txtName.MaxLength = Global.AirstripsDB.Options.AirstripNameMaxLength
+        txtWACNumber.MaxLength = Global.AirstripsDB.Options.AirstripWorldAeronauticalChartNumberMaxLength
+        txtWACName.MaxLength = Global.AirstripsDB.Options.AirstripWorldAeronauticalChartNameMaxLength
+        cmbCategory.MaxLength = Global.AirstripsDB.Options.AirstripCategoryMaxLength
+        txtAbbreviation.MaxLength = Global.AirstripsDB.Options.AirstripAbbreviationMaxLength
+        txtRunway0Slope.MaxLength = Global.AirstripsDB.Options.AirstripRunwaySlopeMaxLength
+        txtRunway1Slope.MaxLength = Global.AirstripsDB.Options.AirstripRunwaySlopeMaxLength
+        cmbRunway0Surfaces.MaxLength = Global.AirstripsDB.Options.AirstripRunwaySurfaceMaxLength
+        cmbRunway1Surfaces.MaxLength = Global.AirstripsDB.Options.AirstripRunwaySurfaceMaxLength
+        txtWindsock.MaxLength = Global.AirstripsDB.Options.AirstripWindsockMaxLength
+        txtMarkers.MaxLength = Global.AirstripsDB.Options.AirstripMarkersMaxLength
+        txtLighting.MaxLength = Global.AirstripsDB.Options.AirstripLightingMaxLength
+        txtFuel.MaxLength = Global.AirstripsDB.Options.AirstripFuelMaxLength
+        txtLastInspectionBy.MaxLength = Global.AirstripsDB.Options.AirstripLastInspectionByMaxLength
+        txtContactName.MaxLength = Global.AirstripsDB.Options.ContactNameMaxLength
+        txtContactPhone.MaxLength = Global.AirstripsDB.Options.ContactPhoneNumberMaxLength
+        txtContactMobile.MaxLength = Global.AirstripsDB.Options.ContactMobilePhoneNumberMaxLength
+        txtContactFax.MaxLength = Global.AirstripsDB.Options.ContactFaxNumberMaxLength
+        txtOwnerName.MaxLength = Global.AirstripsDB.Options.ContactNameMaxLength
+        txtOwnerPhone.MaxLength = Global.AirstripsDB.Options.ContactPhoneNumberMaxLength
+        txtOwnerMobile.MaxLength = Global.AirstripsDB.Options.ContactMobilePhoneNumberMaxLength
+        txtOwnerFax.MaxLength = Global.AirstripsDB.Options.ContactFaxNumberMaxLength
+        cmbState.MaxLength = Global.AirstripsDB.Options.AirstripStateOrTerritoryMaxLength
+        txtReferenceTrack.MaxLength = Global.AirstripsDB.Options.AirstripReferenceTrackMaxLength
 
         ' The Edit menu is the workspace's drop-down menu, so TabSelectedChanged enables it only
         ' on the details tab.
